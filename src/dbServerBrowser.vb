@@ -123,7 +123,7 @@ Public Class dbServerBrowser
 
             btnConnect.Enabled = False
 
-            ZenrilinSplashScreen.Close()
+            LoadSplashScreen.Close()
             LoadSplashScreen.Close()
             Dim infoPos As New ProcessStartInfo()
             ' The runas verb asks for elevation on Windows version 6 and later.
@@ -180,7 +180,7 @@ Public Class dbServerBrowser
         If Not (String.IsNullOrEmpty(My.Settings.DBServer)) Then
             autoConnect(sender, e)
         Else
-            ZenrilinSplashScreen.Hide()
+            LoadSplashScreen.Hide()
         End If
 
     End Sub

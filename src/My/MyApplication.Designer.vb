@@ -22,7 +22,7 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateSplashScreen()
-            Me.SplashScreen = My.Forms.ZeusSplashScreen
+            Me.SplashScreen = My.Forms.LoadSplashScreen
         End Sub
     End Class
 End Namespace
