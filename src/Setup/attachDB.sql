@@ -1,4 +1,5 @@
--- Creates the program's database with its tables and a little starting data.
+-- Creates the program's database with its tables and a little starting data. Run again, it adds
+-- no row twice.
 -- sqlcmd -S "<computer>\ZEUSPOSDBSERVER" -i attachDB.sql
 CREATE DATABASE [POSDATABASE.MDF]
 GO
@@ -90,24 +91,24 @@ CREATE TABLE tblCCTransactionLog (
     PaymetID decimal(18,0) NOT NULL,
     TransDetails nvarchar(max) NULL)
 GO
-INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) VALUES (N'10001', N'New York')
-INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) VALUES (N'33101', N'Miami')
-INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) VALUES (N'90210', N'Beverly Hills')
-INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) VALUES (N'90210', N'West Hollywood')
+INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) SELECT N'10001', N'New York' WHERE NOT EXISTS (SELECT * FROM tblZipCity WHERE CustomerPostalCode = N'10001' AND CustomerCity = N'New York')
+INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) SELECT N'33101', N'Miami' WHERE NOT EXISTS (SELECT * FROM tblZipCity WHERE CustomerPostalCode = N'33101' AND CustomerCity = N'Miami')
+INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) SELECT N'90210', N'Beverly Hills' WHERE NOT EXISTS (SELECT * FROM tblZipCity WHERE CustomerPostalCode = N'90210' AND CustomerCity = N'Beverly Hills')
+INSERT INTO tblZipCity (CustomerPostalCode, CustomerCity) SELECT N'90210', N'West Hollywood' WHERE NOT EXISTS (SELECT * FROM tblZipCity WHERE CustomerPostalCode = N'90210' AND CustomerCity = N'West Hollywood')
 GO
-INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) VALUES (N'Maria', N'Manager', N'1234', 3, 1)
-INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) VALUES (N'Sam', N'Server', N'1111', 1, 0)
-INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) VALUES (N'Carla', N'Cashier', N'2222', 2, 1)
+INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) SELECT N'Maria', N'Manager', N'1234', 3, 1 WHERE NOT EXISTS (SELECT * FROM tblEmployees WHERE FirstName = N'Maria' AND LastName = N'Manager')
+INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) SELECT N'Sam', N'Server', N'1111', 1, 0 WHERE NOT EXISTS (SELECT * FROM tblEmployees WHERE FirstName = N'Sam' AND LastName = N'Server')
+INSERT INTO tblEmployees (FirstName, LastName, EmployeePIN, SecurityLevel, IsCashier) SELECT N'Carla', N'Cashier', N'2222', 2, 1 WHERE NOT EXISTS (SELECT * FROM tblEmployees WHERE FirstName = N'Carla' AND LastName = N'Cashier')
 GO
 -- Restaurant sample data: Retail mode deletes it (systemUtils.deleteSampleData).
-INSERT INTO tblTables (TableName) VALUES (N'Table 1')
-INSERT INTO tblTables (TableName) VALUES (N'Table 2')
-INSERT INTO tblItems (ItemName, ItemPrice) VALUES (N'Burger', 8.50)
-INSERT INTO tblItems (ItemName, ItemPrice) VALUES (N'Pizza', 12.00)
-INSERT INTO tblItems (ItemName, ItemPrice) VALUES (N'Fries', 3.25)
-INSERT INTO tblItems (ItemName, ItemPrice) VALUES (N'Soda', 1.75)
-INSERT INTO tblModifiers (modifierName, modifierPrice) VALUES (N'Extra Cheese', 0.75)
-INSERT INTO tblModifiers (modifierName, modifierPrice) VALUES (N'Bacon', 1.50)
-INSERT INTO tblModifiersPopUp (itemID, modifierID, popUpOrder) VALUES (1, 1, 1)
-INSERT INTO tblModifiersPopUp (itemID, modifierID, popUpOrder) VALUES (1, 2, 2)
+INSERT INTO tblTables (TableName) SELECT N'Table 1' WHERE NOT EXISTS (SELECT * FROM tblTables WHERE TableName = N'Table 1')
+INSERT INTO tblTables (TableName) SELECT N'Table 2' WHERE NOT EXISTS (SELECT * FROM tblTables WHERE TableName = N'Table 2')
+INSERT INTO tblItems (ItemName, ItemPrice) SELECT N'Burger', 8.50 WHERE NOT EXISTS (SELECT * FROM tblItems WHERE ItemName = N'Burger' AND ItemPrice = 8.50)
+INSERT INTO tblItems (ItemName, ItemPrice) SELECT N'Pizza', 12.00 WHERE NOT EXISTS (SELECT * FROM tblItems WHERE ItemName = N'Pizza' AND ItemPrice = 12.00)
+INSERT INTO tblItems (ItemName, ItemPrice) SELECT N'Fries', 3.25 WHERE NOT EXISTS (SELECT * FROM tblItems WHERE ItemName = N'Fries' AND ItemPrice = 3.25)
+INSERT INTO tblItems (ItemName, ItemPrice) SELECT N'Soda', 1.75 WHERE NOT EXISTS (SELECT * FROM tblItems WHERE ItemName = N'Soda' AND ItemPrice = 1.75)
+INSERT INTO tblModifiers (modifierName, modifierPrice) SELECT N'Extra Cheese', 0.75 WHERE NOT EXISTS (SELECT * FROM tblModifiers WHERE modifierName = N'Extra Cheese' AND modifierPrice = 0.75)
+INSERT INTO tblModifiers (modifierName, modifierPrice) SELECT N'Bacon', 1.50 WHERE NOT EXISTS (SELECT * FROM tblModifiers WHERE modifierName = N'Bacon' AND modifierPrice = 1.50)
+INSERT INTO tblModifiersPopUp (itemID, modifierID, popUpOrder) SELECT 1, 1, 1 WHERE NOT EXISTS (SELECT * FROM tblModifiersPopUp WHERE itemID = 1 AND modifierID = 1)
+INSERT INTO tblModifiersPopUp (itemID, modifierID, popUpOrder) SELECT 1, 2, 2 WHERE NOT EXISTS (SELECT * FROM tblModifiersPopUp WHERE itemID = 1 AND modifierID = 2)
 GO
