@@ -259,7 +259,7 @@ Public Class Engine
         code = Regex.Replace(code, "\bGETDATE\s*\(\s*\)", "strftime('%Y-%m-%d %H:%M:%f','now','localtime')", Opt)
         code = Regex.Replace(code, "\bISNULL\s*\(", "IFNULL(", Opt)
         code = Regex.Replace(code, "\b(n?varchar|varbinary)(\]?)\s*\(\s*max\s*\)", "$1$2(-1)", Opt)
-        code = Regex.Replace(code, "(\[\w+\]|\b\w+)(\s*\(\s*\d+\s*(,\s*\d+\s*)?\))?\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?(\s+NOT\s+NULL)?(\s+PRIMARY\s+KEY)?",
+        code = Regex.Replace(code, "(\[\w+\]|\b\w+)(\s*\(\s*\d+\s*(,\s*\d+\s*)?\))?\s+IDENTITY\b\s*(\(\s*\d+\s*,\s*\d+\s*\))?(\s+NOT\s+NULL)?(\s+PRIMARY\s+KEY)?",
                              "INTEGER PRIMARY KEY AUTOINCREMENT", Opt)
         Return code
     End Function

@@ -1,0 +1,126 @@
+Imports System.ServiceModel.Channels
+Imports System.Xml
+
+Public Class StartTests
+
+    Private Shared ReadOnly Property Settings As POS.My.MySettings
+        Get
+            Return POS.My.MySettings.Default
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub SavedServerConnectsAtOnceAndTheMainWindowShows()
+        Settings.DBServer = "localhost\ZEUSPOSDBSERVER"
+        Dim main = POS.My.MyProject.Forms.frmMain
+        main.Show()
+        Ui.Pump()
+        Assert.True(main.Visible)
+        Assert.Contains("Data Source=localhost\ZEUSPOSDBSERVER;", Settings.stringConnection)
+        Assert.Contains("localhost\ZEUSPOSDBSERVER", Settings.twinPosDatabaseConnectionString)
+        Assert.False(POS.My.MyProject.Forms.dbServerBrowser.Visible)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FirstRunFindsThisComputerAttachesTheDatabaseAndSavesTheOperationMode()
+        Settings.DBServer = ""
+        Dim browser As New dbServerBrowser
+        Using answers As New Ui(DialogResult.OK, DialogResult.OK)
+            Ui.ShowDialog(browser,
+                Sub()
+                    Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
+                    browser.btnConnect.PerformClick()
+                    Assert.True(browser.PanelOperationMode.Visible)
+                    browser.btnRestaurantMode.PerformClick()
+                End Sub)
+            Assert.StartsWith("Error While Reading Directories", answers.Texts(0))
+            Assert.Equal("Database created successfully.", answers.Texts(1))
+        End Using
+        Assert.False(Settings.RetailMode)
+        Assert.Equal(POS.My.MyProject.Computer.Name & "\ZEUSPOSDBSERVER", Settings.DBServer)
+        Assert.Contains("Data Source=" & Settings.DBServer & ";Database=POSDATABASE.MDF;", Settings.twinPosDatabaseConnectionString)
+    End Sub
+
+    <Fact>
+    Public Sub SpanishCaptionsWhenTheCultureIsSpanish()
+        Settings.DBServer = "localhost\ZEUSPOSDBSERVER"
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Try
+            Dim browser As New dbServerBrowser
+            browser.Show()
+            Assert.Equal({"Servidor de Base de Datos", "Conectar", "Restaurante", "Almacen"},
+                         {browser.Text, browser.btnConnect.Text, browser.btnRestaurantMode.Text, browser.btnRetailMode.Text})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+End Class
+
+Public Class SelectDatesTests
+
+    <Fact>
+    Public Sub TodayAndYesterdayCloseWithTheirRange()
+        Dim dates As New frmSelectDates
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnToday.PerformClick()))
+        Assert.Equal(Now.Date, dates.datePickerStart.Value)
+        Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
+
+        dates = New frmSelectDates
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnYesterday.PerformClick()))
+        Assert.Equal(Now.Date.AddDays(-1), dates.datePickerStart.Value)
+        Assert.Equal(Now.Date.AddSeconds(-1), dates.datePickerEnd.Value)
+    End Sub
+
+    <Fact>
+    Public Sub OtherShowsTheCalendarPanelAndDoneClosesWithTheChosenRange()
+        Dim dates As New frmSelectDates
+        Dim result = Ui.ShowDialog(dates,
+            Sub()
+                dates.btnCustomDates.PerformClick()
+                Ui.Pump(100)
+                Assert.Equal(346, dates.Height)
+                Assert.True(dates.PanelCalendar.Top + dates.btnDone.Top < dates.ClientSize.Height)
+                dates.datePickerStart.Value = New Date(2026, 3, 1)
+                dates.btnDone.PerformClick()
+            End Sub)
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal(New Date(2026, 3, 1), dates.datePickerStart.Value)
+        Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
+    End Sub
+
+    <Fact>
+    Public Sub SpanishCaptions()
+        POS.My.MySettings.Default.DefaultLanguage = "Español"
+        Try
+            Dim dates As New frmSelectDates
+            Ui.ShowDialog(dates, Sub() dates.Close())
+            Assert.Equal({"Seleccione Fechas", "Hoy", "Ayer", "Otra Fecha", "Desde", "Hasta"},
+                         {dates.Text, dates.btnToday.Text, dates.btnYesterday.Text, dates.btnCustomDates.Text, dates.lblFrom.Text, dates.lblTo.Text})
+        Finally
+            POS.My.MySettings.Default.DefaultLanguage = "English"
+        End Try
+    End Sub
+End Class
+
+Public Class CardServiceMessageTests
+
+    Private Shared Function BodyOf(request As Object, action As String) As XmlElement
+        Dim converter = System.ServiceModel.Description.TypedMessageConverter.Create(request.GetType(), action)
+        Dim message = converter.ToMessage(request, MessageVersion.Soap11)
+        Dim document As New XmlDocument
+        document.Load(message.GetReaderAtBodyContents())
+        Return document.DocumentElement
+    End Function
+
+    <Fact>
+    Public Sub RequestSerializesIntoItsBodyElementWithFieldsInOrderAndUnsetFieldsLeftOut()
+        Dim body As New MW.SaleKeyedRequestBody With {.merchantName = "Shop", .amount = "12.50", .cardNumber = "4111111111111111", .registerNumber = "2"}
+        Dim element = BodyOf(New MW.SaleKeyedRequest(body), "SaleKeyed")
+        Assert.Equal("SaleKeyed", element.LocalName)
+        Assert.Equal("http://schemas.merchantwarehouse.com/merchantware/40/CreditMagensa10/", element.NamespaceURI)
+        Assert.Equal({"merchantName", "amount", "cardNumber", "registerNumber"}, element.ChildNodes.Cast(Of XmlNode).Select(Function(n) n.LocalName))
+        Assert.Equal("12.50", element("amount", element.NamespaceURI).InnerText)
+    End Sub
+End Class
