@@ -222,6 +222,7 @@ Public Class frmCustomers
         Else
             btnDelete.Enabled = True
             btnEdit.Enabled = True
+            refreshCustomerHistory()
             If flagHideNewOrderButton = False Then
                 btnNewOrder.Visible = True
             End If
@@ -414,7 +415,14 @@ Public Class frmCustomers
 
     End Sub
 
+    ''' <summary>
+    ''' Set while the handler below moves the selection itself. Mono raises SelectedIndexChanged for
+    ''' each of those moves, so without it the handler would run itself without end.
+    ''' </summary>
+    Dim flagTabMoving As Boolean
+
     Private Sub TabControlCustomers_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControlCustomers.SelectedIndexChanged
+        If flagTabMoving Then Exit Sub
         ' The tab indexes follow the order the pages are added in the designer: 0 search, 1 info,
         ' 2 open orders, 3 history.
         If TabControlCustomers.SelectedIndex = 2 Then
@@ -422,8 +430,10 @@ Public Class frmCustomers
             btnDelete.Visible = False
             btnEdit.Visible = False
             btnNewOrder.Visible = False
+            flagTabMoving = True
             TabControlCustomers.SelectedIndex = 1
             TabControlCustomers.SelectedIndex = 2
+            flagTabMoving = False
             If Not String.IsNullOrEmpty(txtCustID.Text) Then
                 ' The text is converted to a number for this comparison. The empty check above
                 ' keeps an empty string away from that conversion.
@@ -452,8 +462,10 @@ Public Class frmCustomers
             btnDelete.Visible = False
             btnEdit.Visible = False
             btnNewOrder.Visible = False
+            flagTabMoving = True
             TabControlCustomers.SelectedIndex = 1
             TabControlCustomers.SelectedIndex = 3
+            flagTabMoving = False
             If Not String.IsNullOrEmpty(txtCustID.Text) Then
                 If txtCustID.Text > 0 Then
                     ' The upper bound is one day past the picked date. For example, To set to the
