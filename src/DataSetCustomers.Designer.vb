@@ -58,15 +58,11 @@ Partial Public Class DataSetCustomers
             Me.Columns.Add("CustomerNotes", GetType(String))
             Me.Columns.Add("CustomerDeliveryCharge", GetType(Decimal))
             Me.Columns.Add("CustomerCreatedDate", GetType(Date))
-            Me.Columns.Add("Visible", GetType(Boolean)).DefaultValue = True
+            Me.Columns.Add("Visible", GetType(Boolean))
             Me.Columns.Add("TotalCount", GetType(Integer))
             Me.Columns.Add("TotalSpend", GetType(String))
             Me.Columns.Add("LastOrderDate", GetType(Date))
             Me.Columns.Add("LastOrderAmount", GetType(String))
-            ' Mono's binding writes into the row only the boxes a user leaves, not the Visible flag
-            ' and created date that SaveAll sets in code: a new row starts with them (Visible's
-            ' default above).
-            AddHandler Me.TableNewRow, Sub(sender, e) e.Row("CustomerCreatedDate") = Now
         End Sub
     End Class
 

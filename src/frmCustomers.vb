@@ -148,6 +148,8 @@ Public Class frmCustomers
                 Me.Validate()
                 Me.TblCustomersBindingSource.EndEdit()
                 Me.TblCustomersTableAdapter.Update(Me.DataSetCustomers.tblCustomers)
+                ' Mono's binding keeps showing a new row's temporary ID after Update until this.
+                Me.TblCustomersBindingSource.ResetBindings(False)
                 btnNewCustomer.Enabled = True
                 btnEdit.Enabled = True
                 btnDelete.Enabled = True
@@ -168,6 +170,32 @@ Public Class frmCustomers
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Writes the bound boxes' texts into the customer row, as Validate and EndEdit do on Windows.
+    ''' Under Mono, Validate does nothing, EndEdit writes no box and a box on a tab not yet shown is
+    ''' not bound, so values set in code (the created date, the postal code looked up, the order
+    ''' totals) would not be saved. An empty box, or a text its column does not take, is left out.
+    ''' </summary>
+    Private Shadows Function Validate() As Boolean
+        Dim customer As DataRowView = TblCustomersBindingSource.Current
+        Dim boxes As New Stack(Of Control)({Me})
+        Do While boxes.Count > 0
+            Dim box As Control = boxes.Pop()
+            For Each child As Control In box.Controls
+                boxes.Push(child)
+            Next
+            For Each boxBinding As Binding In box.DataBindings
+                If boxBinding.DataSource Is TblCustomersBindingSource And box.Text <> "" Then
+                    Try
+                        customer(boxBinding.BindingMemberInfo.BindingField) = box.Text
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
+        Loop
+        Return True
+    End Function
+
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewCustomer.Click
         flagNew = True
         TabControlCustomers.SelectedTab = TabControlCustomers.TabPages("TabPageCustomerInfo")
@@ -182,6 +210,8 @@ Public Class frmCustomers
         ' AddNew makes the blank row current, so every bound text box now edits it until SaveAll
         ' commits it.
         TblCustomersBindingSource.AddNew()
+        ' Mono's AddNew leaves the position on the found customer; this makes the new row current.
+        TblCustomersBindingSource.Position = TblCustomersBindingSource.Count - 1
 
         CustomerPhoneTextBox.Focus()
 

@@ -1,0 +1,266 @@
+Imports System.Runtime.ExceptionServices
+Imports POS
+
+Public Class OrderTests
+    ' The customer screen's default instance, as the program opens it, with an employee of the
+    ' given security level validated and the customer of the phone found.
+    Private Shared Function OpenCustomerScreen(phone As String, Optional level As String = "2") As frmCustomers
+        With POS.My.MyProject.Forms.frmEmpValidator
+            .EmployeeID.Text = "3"
+            .EmpFirstName.Text = "Carla"
+            .EmpLastName.Text = "Cashier"
+            .SecurityLevel.Text = level
+            .IsCashier.Text = "True"
+        End With
+        Dim form = POS.My.MyProject.Forms.frmCustomers
+        form.Show()
+        Ui.Pump()
+        form.txtPhoneNumber.Text = phone
+        form.btnSearch.PerformClick()
+        Ui.Pump()
+        Return form
+    End Function
+
+    ' A menu item of the test's own: Retail mode deletes the sample items.
+    Private Shared Function AddItem(name As String, price As Decimal) As String
+        name = name & " " & UniquePhone().Substring(6)
+        Scalar("INSERT INTO tblItems (ItemName, ItemPrice) VALUES (@p0, @p1)", name, price)
+        Return name
+    End Function
+
+    Private Shared Sub Touch(menu As frmMenu, ParamArray items() As String)
+        For Each item In items
+            menu.flpItems.Controls.OfType(Of Button)().Single(Function(b) b.Text = item).PerformClick()
+        Next
+    End Sub
+
+    ' New Order on the customer screen: the items touched, then Save.
+    Private Shared Function PlaceOrder(customers As frmCustomers, ParamArray items() As String) As Decimal
+        customers.btnNewOrder.PerformClick()
+        Ui.Pump()
+        Dim menu = POS.My.MyProject.Forms.frmMenu
+        Touch(menu, items)
+        menu.btnSave.PerformClick()
+        Ui.Pump()
+        Return CDec(Scalar("SELECT MAX(OrderID) FROM tblOrders WHERE CustomerID = @p0", CDec(customers.txtCustID.Text)))
+    End Function
+
+    ' Runs the action, which shows a dialog of type T modally, and the steps on that dialog once it
+    ' is up; the steps must close it.
+    Private Shared Sub OnDialog(Of T As Form)(action As Action, steps As Action(Of T))
+        Dim failure As Exception = Nothing
+        Dim shown = False
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                If dialog Is Nothing Then Return
+                timer.Stop()
+                shown = True
+                Try
+                    Ui.Pump()
+                    steps(dialog)
+                Catch ex As Exception
+                    failure = ex
+                    dialog.Close()
+                End Try
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
+        Assert.True(shown, GetType(T).Name & " was not shown")
+    End Sub
+
+    ' The customer screen's tab handler selects tab 1 and then its own tab again. .NET raises no
+    ' SelectedIndexChanged for those nested selections; Mono does, which recurses without end, so
+    ' here the nested selections are cancelled, leaving the handler to run once as on .NET.
+    Private Shared Sub ShowTab(customers As frmCustomers, index As Integer)
+        Dim selecting = False
+        Dim guard As TabControlCancelEventHandler = Sub(sender, e)
+                                                        e.Cancel = selecting
+                                                        selecting = True
+                                                    End Sub
+        AddHandler customers.TabControlCustomers.Selecting, guard
+        customers.TabControlCustomers.SelectedIndex = index
+        RemoveHandler customers.TabControlCustomers.Selecting, guard
+        Ui.Pump()
+    End Sub
+
+    Private Shared Function Amount(sql As String, ParamArray values() As Object) As Decimal
+        Return CDec(Scalar(sql, values))
+    End Function
+
+    <Fact>
+    Public Sub NewOrderIsSavedAsAnOpenOrderOfTheCustomer()
+        Dim phone = UniquePhone()
+        Dim customerID = AddCustomer(phone, "Olga", "Order")
+        Dim burger = AddItem("Burger", 8.5D), fries = AddItem("Fries", 3.25D)
+        Dim customers = OpenCustomerScreen(phone)
+        customers.btnNewOrder.PerformClick()
+        Ui.Pump()
+        Dim menu = POS.My.MyProject.Forms.frmMenu
+        Assert.True(menu.Visible)
+        Assert.Equal(FormWindowState.Minimized, POS.My.MyProject.Forms.frmMain.WindowState)
+        Touch(menu, burger, fries)
+        Assert.Equal(2, menu.dgvOrder.Rows.Count)
+        Assert.Contains("11.75", menu.lblTotal.Text)
+        Dim ticketBefore = Scalar("SELECT MAX(TicketNumber) FROM tblOrders")
+        menu.btnSave.PerformClick()
+        Ui.Pump()
+        Assert.True(menu.IsDisposed)
+
+        Dim orderID = Amount("SELECT OrderID FROM tblOrders WHERE CustomerID = @p0", customerID)
+        Assert.Equal(11.75D, Amount("SELECT AmoutDue FROM tblOrders WHERE OrderID = @p0", orderID))
+        Assert.Equal(3D, Amount("SELECT EmployeeID FROM tblOrders WHERE OrderID = @p0", orderID))
+        Assert.Equal(If(ticketBefore Is DBNull.Value, 0, CInt(ticketBefore)) + 1, CInt(Scalar("SELECT TicketNumber FROM tblOrders WHERE OrderID = @p0", orderID)))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM tblOrderDetails WHERE OrderID = @p0", orderID)))
+
+        ShowTab(customers, 2)
+        Dim open = customers.OrdersDataSet.tblOpenOrders
+        Assert.Equal(1, open.Rows.Count)
+        Assert.Equal(orderID, CDec(open.Rows(0)("OrderID")))
+        Assert.Equal(11.75D, CDec(open.Rows(0)("AmoutDue")))
+        Assert.Equal("Olga Order", open.Rows(0)("CustomerFullName"))
+        Assert.True(customers.btnRecall.Visible)
+        Assert.True(customers.btnSettle.Visible)
+        customers.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RecalledOrderShowsItsLinesAndTakesMore()
+        Dim phone = UniquePhone()
+        AddCustomer(phone, "Rita", "Recall")
+        Dim burger = AddItem("Burger", 8.5D), fries = AddItem("Fries", 3.25D), soda = AddItem("Soda", 1.75D)
+        Dim orderID = PlaceOrder(OpenCustomerScreen(phone), burger, fries)
+        Dim customers = OpenCustomerScreen(phone)
+        ShowTab(customers, 2)
+        OnDialog(Of frmOpenOrders)(AddressOf customers.btnRecall.PerformClick,
+            Sub(list)
+                Assert.Equal("Rita Recall", list.Text)
+                Assert.Equal(1, list.dgvOrders.Rows.Count)
+                list.btnRecall.PerformClick()
+            End Sub)
+        Assert.True(customers.IsDisposed)
+        Dim menu = POS.My.MyProject.Forms.frmMenu
+        Ui.Pump()
+        Assert.True(menu.Visible)
+        Assert.Equal({burger, fries}, menu.dgvOrder.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+        Assert.Contains("11.75", menu.lblTotal.Text)
+        Touch(menu, soda)
+        menu.btnSave.PerformClick()
+        Ui.Pump()
+
+        Assert.Equal(13.5D, Amount("SELECT AmoutDue FROM tblOrders WHERE OrderID = @p0", orderID))
+        Assert.Equal(3, CInt(Scalar("SELECT COUNT(*) FROM tblOrderDetails WHERE OrderID = @p0", orderID)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM tblOrderDetails WHERE OrderID = @p0 AND ItemName = @p1", orderID, burger)))
+    End Sub
+
+    <Fact>
+    Public Sub SettleTakesCashUntilPaidThenTheOrderIsHistory()
+        Dim phone = UniquePhone()
+        AddCustomer(phone, "Sid", "Settle")
+        Dim orderID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Pizza", 12D))
+        Dim customers = OpenCustomerScreen(phone, level:="2")
+        ShowTab(customers, 2)
+        OnDialog(Of frmSettle)(AddressOf customers.btnSettle.PerformClick,
+            Sub(settle)
+                Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
+                Assert.Contains("12.00", settle.lblAmountDue.Text)
+                settle.txtAmountTendered.Text = "5"
+                settle.btnPay.PerformClick()
+                Assert.Contains("7.00", settle.lblAmountDue.Text)
+                Assert.True(CBool(Scalar("SELECT OrderOpen FROM tblOrders WHERE OrderID = @p0", orderID)))
+                settle.txtAmountTendered.Text = "10"
+                settle.btnPay.PerformClick()
+                Assert.Contains("3.00", settle.lblChange.Text)
+                Assert.Contains("0.00", settle.lblAmountDue.Text)
+                Assert.False(settle.btnPay.Enabled)
+                settle.btnDone.PerformClick()
+            End Sub)
+
+        Assert.False(CBool(Scalar("SELECT OrderOpen FROM tblOrders WHERE OrderID = @p0", orderID)))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM tblPayments WHERE OrderID = @p0 AND CashierID = 3 AND PaymentMethod = 1", orderID)))
+        Assert.Equal(12D, Amount("SELECT SUM(AmountPaid) FROM tblPayments WHERE OrderID = @p0", orderID))
+        Assert.Equal(15D, Amount("SELECT SUM(AmountTendered) FROM tblPayments WHERE OrderID = @p0", orderID))
+
+        customers = OpenCustomerScreen(phone)
+        ShowTab(customers, 2)
+        Assert.Equal(0, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
+        ShowTab(customers, 3)
+        Assert.Equal(orderID, CDec(customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Single()("OrderID")))
+        customers.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SettleBelowLevelTwoNeedsASecondEmployeeAboveLevelOne()
+        Dim phone = UniquePhone()
+        AddCustomer(phone, "Abe", "Authorize")
+        Dim orderID = PlaceOrder(OpenCustomerScreen(phone, level:="1"), AddItem("Fries", 3.25D))
+        Dim customers = OpenCustomerScreen(phone, level:="1")
+        ShowTab(customers, 2)
+        Assert.True(customers.btnRecall.Visible)
+        Assert.False(customers.btnSettle.Visible)
+        customers.Close()
+
+        ' A cashier signed in on a showing menu: the customer screen then has no security level.
+        Dim settings = POS.My.MySettings.Default
+        settings.AskPasswordForMenuEntry = False
+        settings.CurrentCashierID = 3
+        Dim menu = POS.My.MyProject.Forms.frmMenu
+        menu.Show()
+        Try
+            customers = OpenCustomerScreen(phone)
+            ShowTab(customers, 2)
+            Using ui As New Ui(DialogResult.OK)
+                OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
+                    Sub(validator)
+                        validator.txtPIN.Text = "1111"
+                        validator.btnOK.PerformClick()
+                    End Sub)
+                Assert.Equal({"You are not authorized to receive payments."}, ui.Texts)
+            End Using
+            OnDialog(Of frmSettle)(
+                Sub() OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
+                    Sub(validator)
+                        validator.txtPIN.Text = "2222"
+                        validator.btnOK.PerformClick()
+                    End Sub),
+                Sub(settle)
+                    Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
+                    Assert.Equal("3", settle.txtEmpID.Text)
+                    Assert.Contains("3.25", settle.lblAmountDue.Text)
+                    settle.btnDone.PerformClick()
+                End Sub)
+            Assert.True(customers.IsDisposed)
+        Finally
+            settings.AskPasswordForMenuEntry = True
+            settings.CurrentCashierID = 0
+            menu.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SettleRefusesAMissingOrNonNumericAmount()
+        Dim phone = UniquePhone()
+        AddCustomer(phone, "Nora", "Numbers")
+        Dim orderID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Soda", 1.75D))
+        POS.My.MyProject.Forms.frmCustomers.Close()
+        Dim settle = POS.My.MyProject.Forms.frmSettle
+        settle.txtSearchOrderID.Text = orderID.ToString()
+        settle.ChkBoxOrder.Checked = True
+        settle.txtEmpID.Text = "3"
+        settle.Show()
+        Ui.Pump()
+        Using ui As New Ui(DialogResult.OK, DialogResult.OK)
+            For Each entry In {"", "ten"}
+                settle.txtAmountTendered.Text = entry
+                settle.btnPay.PerformClick()
+            Next
+            Assert.Equal(2, ui.Texts.Count)
+        End Using
+        Assert.Contains("1.75", settle.lblAmountDue.Text)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM tblPayments WHERE OrderID = @p0", orderID)))
+        settle.Close()
+    End Sub
+End Class
