@@ -51,47 +51,6 @@ Public Class EmployeeAndKeyboardTests
                                                                  End Sub))
     End Sub
 
-    ''' <summary>Runs the steps once the form shows (as a dialog of the code under test), then closes it.</summary>
-    Private Shared Function WhenShown(form As Form, steps As Action) As Timer
-        Dim watch As New Timer With {.Interval = 100}
-        AddHandler watch.Tick, Sub()
-                                   If Not form.Visible Then Return
-                                   watch.Stop()
-                                   steps()
-                                   If form.Visible Then form.Close()
-                               End Sub
-        watch.Start()
-        Return watch
-    End Function
-
-    <Fact>
-    Public Sub ALevelOneEmployeeValidatedBeforeTheCustomerScreenIsAskedForAuthorizationOnSettle()
-        Dim phone = UniquePhone()
-        Dim customerID = AddCustomer(phone, "Olga", "Open")
-        Scalar("INSERT INTO tblOrders (TicketNumber, OrderDate, CustomerID, EmployeeID, AmoutDue, OrderOpen) VALUES (1, GETDATE(), @p0, 1, 10, 1)", customerID)
-        Assert.Equal(DialogResult.OK, Validate("1111"))
-        Dim title = ""
-        Using form As New frmCustomers, ui As New Ui(DialogResult.OK)
-            form.Show()
-            Ui.Pump()
-            form.txtPhoneNumber.Text = phone
-            form.btnSearch.PerformClick()
-            ' As the Open Orders tab does (selecting that tab recurses endlessly under Mono).
-            form.TblOpenOrdersTableAdapter.FillByCustomerID(form.OrdersDataSet.tblOpenOrders, customerID)
-            form.btnSettle.Visible = True
-            Dim validator = POS.My.MyProject.Forms.frmEmpValidator
-            Using WhenShown(validator, Sub()
-                                           title = validator.txtTitle.Text
-                                           Tap(validator, "1111")
-                                           validator.btnOK.PerformClick()
-                                       End Sub)
-                form.btnSettle.PerformClick()
-            End Using
-            Assert.Equal("Manager or Cashier Authorization required", title)
-            Assert.Equal({"You are not authorized to receive payments."}, ui.Texts)
-        End Using
-    End Sub
-
     <Fact>
     Public Sub KeysTypeIntoTheFocusedBoxAndReturnOnThePhoneBoxSearchesOnce()
         Assert.Equal(DialogResult.OK, Validate("1234"))

@@ -72,18 +72,8 @@ Public Class OrderTests
         Assert.True(shown, GetType(T).Name & " was not shown")
     End Sub
 
-    ' The customer screen's tab handler selects tab 1 and then its own tab again. .NET raises no
-    ' SelectedIndexChanged for those nested selections; Mono does, which recurses without end, so
-    ' here the nested selections are cancelled, leaving the handler to run once as on .NET.
     Private Shared Sub ShowTab(customers As frmCustomers, index As Integer)
-        Dim selecting = False
-        Dim guard As TabControlCancelEventHandler = Sub(sender, e)
-                                                        e.Cancel = selecting
-                                                        selecting = True
-                                                    End Sub
-        AddHandler customers.TabControlCustomers.Selecting, guard
         customers.TabControlCustomers.SelectedIndex = index
-        RemoveHandler customers.TabControlCustomers.Selecting, guard
         Ui.Pump()
     End Sub
 
