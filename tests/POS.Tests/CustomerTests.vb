@@ -15,6 +15,14 @@ Friend Module CustomerSql
         End Using
     End Function
 
+    Function SelectRows(sql As String, tableName As String) As DataTable
+        Dim table As New DataTable(tableName)
+        Using adapter As New SqlDataAdapter(sql, POS.My.MySettings.Default.twinPosDatabaseConnectionString)
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+
     Function UniquePhone() As String
         SyncLock unique
             Return "555" & unique.Next(1000000, 9999999)

@@ -22,8 +22,11 @@ Public Class StartTests
         main.Close()
     End Sub
 
-    <Fact>
-    Public Sub FirstRunFindsThisComputerAttachesTheDatabaseAndSavesTheOperationMode()
+    ''' <summary>
+    ''' The first run, no server saved: the network listing fails under Mono with its message, this
+    ''' computer's instance is listed, Connect attaches the database and the mode is chosen.
+    ''' </summary>
+    Private Shared Sub FirstRun(chooseMode As Func(Of dbServerBrowser, Button))
         Settings.DBServer = ""
         Dim browser As New dbServerBrowser
         Using answers As New Ui(DialogResult.OK, DialogResult.OK)
@@ -32,14 +35,44 @@ Public Class StartTests
                     Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
                     browser.btnConnect.PerformClick()
                     Assert.True(browser.PanelOperationMode.Visible)
-                    browser.btnRestaurantMode.PerformClick()
+                    chooseMode(browser).PerformClick()
                 End Sub)
             Assert.StartsWith("Error While Reading Directories", answers.Texts(0))
             Assert.Equal("Database created successfully.", answers.Texts(1))
         End Using
-        Assert.False(Settings.RetailMode)
         Assert.Equal(POS.My.MyProject.Computer.Name & "\ZEUSPOSDBSERVER", Settings.DBServer)
         Assert.Contains("Data Source=" & Settings.DBServer & ";Database=POSDATABASE.MDF;", Settings.twinPosDatabaseConnectionString)
+    End Sub
+
+    <Fact>
+    Public Sub FirstRunInRestaurantMode()
+        FirstRun(Function(browser) browser.btnRestaurantMode)
+        Assert.False(Settings.RetailMode)
+        Assert.NotEqual(0, CInt(Scalar("SELECT COUNT(*) FROM tblItems")))
+    End Sub
+
+    <Fact>
+    Public Sub FirstRunInRetailModeLeavesNoSampleRows()
+        Dim tables = {"tblTables", "tblItems", "tblModifiers", "tblModifiersPopUp"}
+        Dim saved = tables.Select(Function(table) SelectRows("SELECT * FROM " & table, table)).ToList()
+        Try
+            FirstRun(Function(browser) browser.btnRetailMode)
+            Assert.True(Settings.RetailMode)
+            For Each table In tables
+                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM " & table)))
+            Next
+        Finally
+            Settings.RetailMode = False
+            ' Other tests use the sample menu: it goes back with its ids.
+            For Each rows In saved
+                Dim columns = rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList()
+                Dim insert = String.Format("SET IDENTITY_INSERT {0} ON; INSERT INTO {0} ({1}) VALUES (@p{2}); SET IDENTITY_INSERT {0} OFF",
+                                           rows.TableName, String.Join(", ", columns), String.Join(", @p", Enumerable.Range(0, columns.Count)))
+                For Each row As DataRow In rows.Rows
+                    Scalar(insert, row.ItemArray)
+                Next
+            Next
+        End Try
     End Sub
 
     <Fact>
