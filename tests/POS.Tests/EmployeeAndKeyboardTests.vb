@@ -24,8 +24,7 @@ Public Class EmployeeAndKeyboardTests
 
     <Fact>
     Public Sub PinGivesTheEmployeeAndAWrongPinIsRefusedUntilARightOne()
-        Dim validator As New frmEmpValidator
-        Using ui As New Ui(DialogResult.OK)
+        Using validator As New frmEmpValidator, ui As New Ui(DialogResult.OK)
             Dim result = Ui.ShowDialog(validator,
                 Sub()
                     Tap(validator, "9999")
@@ -37,18 +36,19 @@ Public Class EmployeeAndKeyboardTests
                     validator.btnOK.PerformClick()
                 End Sub)
             Assert.Equal(DialogResult.OK, result)
+            Assert.Equal({"3", "Carla", "Cashier", "2", "True"},
+                         {validator.EmployeeID.Text, validator.EmpFirstName.Text, validator.EmpLastName.Text, validator.SecurityLevel.Text, validator.IsCashier.Text})
         End Using
-        Assert.Equal({"3", "Carla", "Cashier", "2", "True"},
-                     {validator.EmployeeID.Text, validator.EmpFirstName.Text, validator.EmpLastName.Text, validator.SecurityLevel.Text, validator.IsCashier.Text})
     End Sub
 
     <Fact>
     Public Sub CancelClosesTheValidatorWithCancel()
-        Dim validator As New frmEmpValidator
-        Assert.Equal(DialogResult.Cancel, Ui.ShowDialog(validator, Sub()
-                                                                     Tap(validator, "1234")
-                                                                     validator.btnCancel.PerformClick()
-                                                                 End Sub))
+        Using validator As New frmEmpValidator
+            Assert.Equal(DialogResult.Cancel, Ui.ShowDialog(validator, Sub()
+                                                                         Tap(validator, "1234")
+                                                                         validator.btnCancel.PerformClick()
+                                                                     End Sub))
+        End Using
     End Sub
 
     <Fact>
@@ -99,6 +99,22 @@ Public Class EmployeeAndKeyboardTests
             End Using
         Finally
             POS.My.MySettings.Default.DefaultLanguage = language
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RetailCaptionsOnTheCustomerScreen()
+        Assert.Equal(DialogResult.OK, Validate("1234"))
+        POS.My.MySettings.Default.RetailMode = True
+        Try
+            Using form As New frmCustomers
+                form.Show()
+                Ui.Pump()
+                Assert.Equal({"Open Invoices", "New Sale"}, {form.TabPageOpenOrders.Text, form.btnNewOrder.Text})
+                Assert.False(form.lblTable.Visible)
+            End Using
+        Finally
+            POS.My.MySettings.Default.RetailMode = False
         End Try
     End Sub
 End Class

@@ -28,8 +28,7 @@ Public Class StartTests
     ''' </summary>
     Private Shared Sub FirstRun(chooseMode As Func(Of dbServerBrowser, Button))
         Settings.DBServer = ""
-        Dim browser As New dbServerBrowser
-        Using answers As New Ui(DialogResult.OK, DialogResult.OK)
+        Using browser As New dbServerBrowser, answers As New Ui(DialogResult.OK, DialogResult.OK)
             Ui.ShowDialog(browser,
                 Sub()
                     Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
@@ -81,10 +80,11 @@ Public Class StartTests
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
         Try
-            Dim browser As New dbServerBrowser
-            browser.Show()
-            Assert.Equal({"Servidor de Base de Datos", "Conectar", "Restaurante", "Almacen"},
-                         {browser.Text, browser.btnConnect.Text, browser.btnRestaurantMode.Text, browser.btnRetailMode.Text})
+            Using browser As New dbServerBrowser
+                browser.Show()
+                Assert.Equal({"Servidor de Base de Datos", "Conectar", "Restaurante", "Almacen"},
+                             {browser.Text, browser.btnConnect.Text, browser.btnRestaurantMode.Text, browser.btnRetailMode.Text})
+            End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
@@ -95,42 +95,45 @@ Public Class SelectDatesTests
 
     <Fact>
     Public Sub TodayAndYesterdayCloseWithTheirRange()
-        Dim dates As New frmSelectDates
-        Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnToday.PerformClick()))
-        Assert.Equal(Now.Date, dates.datePickerStart.Value)
-        Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
-
-        dates = New frmSelectDates
-        Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnYesterday.PerformClick()))
-        Assert.Equal(Now.Date.AddDays(-1), dates.datePickerStart.Value)
-        Assert.Equal(Now.Date.AddSeconds(-1), dates.datePickerEnd.Value)
+        Using dates As New frmSelectDates
+            Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnToday.PerformClick()))
+            Assert.Equal(Now.Date, dates.datePickerStart.Value)
+            Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
+        End Using
+        Using dates As New frmSelectDates
+            Assert.Equal(DialogResult.OK, Ui.ShowDialog(dates, Sub() dates.btnYesterday.PerformClick()))
+            Assert.Equal(Now.Date.AddDays(-1), dates.datePickerStart.Value)
+            Assert.Equal(Now.Date.AddSeconds(-1), dates.datePickerEnd.Value)
+        End Using
     End Sub
 
     <Fact>
     Public Sub OtherShowsTheCalendarPanelAndDoneClosesWithTheChosenRange()
-        Dim dates As New frmSelectDates
-        Dim result = Ui.ShowDialog(dates,
-            Sub()
-                dates.btnCustomDates.PerformClick()
-                Ui.Pump(100)
-                Assert.Equal(346, dates.Height)
-                Assert.True(dates.PanelCalendar.Top + dates.btnDone.Top < dates.ClientSize.Height)
-                dates.datePickerStart.Value = New Date(2026, 3, 1)
-                dates.btnDone.PerformClick()
-            End Sub)
-        Assert.Equal(DialogResult.OK, result)
-        Assert.Equal(New Date(2026, 3, 1), dates.datePickerStart.Value)
-        Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
+        Using dates As New frmSelectDates
+            Dim result = Ui.ShowDialog(dates,
+                Sub()
+                    dates.btnCustomDates.PerformClick()
+                    Ui.Pump(100)
+                    Assert.Equal(346, dates.Height)
+                    Assert.True(dates.PanelCalendar.Top + dates.btnDone.Top < dates.ClientSize.Height)
+                    dates.datePickerStart.Value = New Date(2026, 3, 1)
+                    dates.btnDone.PerformClick()
+                End Sub)
+            Assert.Equal(DialogResult.OK, result)
+            Assert.Equal(New Date(2026, 3, 1), dates.datePickerStart.Value)
+            Assert.Equal(Now.Date.AddDays(1).AddSeconds(-1), dates.datePickerEnd.Value)
+        End Using
     End Sub
 
     <Fact>
     Public Sub SpanishCaptions()
         POS.My.MySettings.Default.DefaultLanguage = "Español"
         Try
-            Dim dates As New frmSelectDates
-            Ui.ShowDialog(dates, Sub() dates.Close())
-            Assert.Equal({"Seleccione Fechas", "Hoy", "Ayer", "Otra Fecha", "Desde", "Hasta"},
-                         {dates.Text, dates.btnToday.Text, dates.btnYesterday.Text, dates.btnCustomDates.Text, dates.lblFrom.Text, dates.lblTo.Text})
+            Using dates As New frmSelectDates
+                Ui.ShowDialog(dates, Sub() dates.Close())
+                Assert.Equal({"Seleccione Fechas", "Hoy", "Ayer", "Otra Fecha", "Desde", "Hasta"},
+                             {dates.Text, dates.btnToday.Text, dates.btnYesterday.Text, dates.btnCustomDates.Text, dates.lblFrom.Text, dates.lblTo.Text})
+            End Using
         Finally
             POS.My.MySettings.Default.DefaultLanguage = "English"
         End Try
