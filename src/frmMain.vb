@@ -11,7 +11,7 @@ Public Class frmMain
     Private Sub btnCustomers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCustomers.Click
         ' frmCustomers_Load reads the employee validated here.
         If frmEmpValidator.ShowDialog() = DialogResult.OK Then
-            frmCustomers.Show()
+            frmCustomers.ShowDialog()
         End If
     End Sub
 End Class

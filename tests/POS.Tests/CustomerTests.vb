@@ -223,6 +223,24 @@ Public Class CustomerTests
     End Sub
 
     <Fact>
+    Public Sub DoneClosesWithCancelWhenEmptyAndSavesANewCustomer()
+        Using form As New frmCustomers
+            Assert.Equal(DialogResult.Cancel, Ui.ShowDialog(form, Sub() Click(form.btnDone)))
+        End Using
+        Dim phone = UniquePhone()
+        Using form As New frmCustomers
+            Assert.Equal(DialogResult.OK, Ui.ShowDialog(form,
+                Sub()
+                    Click(form.btnNewCustomer)
+                    Type(form.CustomerPhoneTextBox, phone)
+                    Type(form.CustomerNameTextBox, "Dora")
+                    Click(form.btnDone)
+                End Sub))
+        End Using
+        Assert.Equal("Dora", Scalar("SELECT CustomerName FROM tblCustomers WHERE CustomerPhone = @p0 AND Visible = 1", phone))
+    End Sub
+
+    <Fact>
     Public Sub SearchShowsTheCustomersOrderTotals()
         Dim phone = UniquePhone()
         Dim id = AddCustomer(phone, "Olga", "Orders")

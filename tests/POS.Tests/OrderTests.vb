@@ -150,9 +150,15 @@ Public Class OrderTests
     Public Sub SettleTakesCashUntilPaidThenTheOrderIsHistory()
         Dim phone = UniquePhone()
         AddCustomer(phone, "Sid", "Settle")
+        Dim firstID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Fries", 3.25D))
         Dim orderID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Pizza", 12D))
         Dim customers = OpenCustomerScreen(phone, level:="2")
         ShowTab(customers, 2)
+        ' The second order's item on the Open Orders tab is clicked, as a user picks it.
+        Dim items = customers.DataRepeaterOrders.Controls.Cast(Of Control).Where(Function(c) c.Controls.ContainsKey("OrderIDLabel1")).ToList()
+        Assert.Equal(2, items.Count)
+        Dim second = items.Single(Function(c) c.Controls("OrderIDLabel1").Text = orderID.ToString())
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(second, {EventArgs.Empty})
         OnDialog(Of frmSettle)(AddressOf customers.btnSettle.PerformClick,
             Sub(settle)
                 Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
@@ -176,9 +182,18 @@ Public Class OrderTests
 
         customers = OpenCustomerScreen(phone)
         ShowTab(customers, 2)
-        Assert.Equal(0, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
+        Assert.Equal({firstID}, customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))))
         ShowTab(customers, 3)
-        Assert.Equal(orderID, CDec(customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Single()("OrderID")))
+        Assert.Equal({firstID, orderID}, customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))).OrderBy(Function(id) id))
+        ' The history's range: From tomorrow finds none; To today takes today's orders.
+        customers.DateTimePickerFrom.Value = Now.Date.AddDays(1)
+        customers.DateTimePickerTo.Value = Now.Date.AddDays(1)
+        customers.btnRefresh.PerformClick()
+        Assert.Equal(0, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
+        customers.DateTimePickerFrom.Value = Now.Date
+        customers.DateTimePickerTo.Value = Now.Date
+        customers.btnRefresh.PerformClick()
+        Assert.Equal(2, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
         customers.Close()
     End Sub
 
