@@ -124,7 +124,6 @@ Public Class dbServerBrowser
             btnConnect.Enabled = False
 
             LoadSplashScreen.Close()
-            LoadSplashScreen.Close()
             Dim infoPos As New ProcessStartInfo()
             ' The runas verb asks for elevation on Windows version 6 and later.
             If Environment.OSVersion.Version.Major >= 6 Then   ' Windows Vista or higher
