@@ -575,6 +575,16 @@ Public Class frmCustomers
         End If
     End Sub
 
+    ''' <summary>
+    ''' Settle and Recall dispose this screen before they show their dialog. Under Mono, a modal form
+    ''' disposed inside its own modal loop posts the quit that ends that loop: the dialog shown next
+    ''' takes it and closes at once, and this loop never ends. While modal, the screen is closed
+    ''' instead; frmMain disposes it once its loop is over.
+    ''' </summary>
+    Private Overloads Sub Dispose()
+        If Modal Then Close() Else MyBase.Dispose()
+    End Sub
+
     Private Sub btnRecall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecall.Click
         ' Recall does nothing while frmMenu.setTableFromEntree is set.
         If Not frmMenu.setTableFromEntree Then

@@ -12,6 +12,8 @@ Public Class frmMain
         ' frmCustomers_Load reads the employee validated here.
         If frmEmpValidator.ShowDialog() = DialogResult.OK Then
             frmCustomers.ShowDialog()
+            ' The next opening loads the employee validated then into a new screen.
+            frmCustomers.Dispose()
         End If
     End Sub
 End Class

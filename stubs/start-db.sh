@@ -45,7 +45,9 @@ cat "$log"
 
 # Under Mono, Process.Start runs "C:\Program Files\...\sqlcmd.exe" as /Program Files/.../sqlcmd.exe,
 # while FileExists looks for a file of that whole name in the current folder, and the unquoted
-# argument C:\ZenrilinPOS\Setup\attachDB.sql arrives as C:ZenrilinPOSSetupattachDB.sql.
+# script argument (the setup folder that attachDB names, read from src/dbServerBrowser.vb, then
+# \attachDB.sql) arrives without its backslashes.
+setup=$(sed -n 's/.*Dim setupDrive As String = "\(.*\)".*/\1/p' "$root/src/dbServerBrowser.vb")
 bin="/Program Files/Microsoft SQL Server/90/Tools/Binn"
 mkdir -p "$bin"
 cat > "$bin/sqlcmd.exe" <<SCRIPT
@@ -55,5 +57,5 @@ SCRIPT
 chmod +x "$bin/sqlcmd.exe"
 mkdir -p "$workdir"
 touch "$workdir/C:\\Program Files\\Microsoft SQL Server\\90\\Tools\\Binn\\sqlcmd.exe"
-ln -sfn "$root/src/Setup/attachDB.sql" "$workdir/C:ZenrilinPOSSetupattachDB.sql"
+ln -sfn "$root/src/Setup/attachDB.sql" "$workdir/${setup//\\/}attachDB.sql"
 echo "sqlcmd laid out for programs started in $workdir"

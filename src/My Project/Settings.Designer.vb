@@ -143,7 +143,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=localhost\ZEUSPOSDBSERVER;Database=POSDATABASE.MDF;User ID=sa;Password=YOUR_SA_PASSWORD;Trusted_Connection=False;")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
         Public ReadOnly Property twinPosDatabaseConnectionString() As String
             Get
                 'The table adapters connect with the connection dbServerBrowser saved, once it has saved one.
@@ -157,7 +157,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=localhost\ZEUSPOSDBSERVER;Database=POSDATABASE.MDF;User ID=sa;Password=YOUR_SA_PASSWORD;Trusted_Connection=False;")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
         Public ReadOnly Property velbeNoDatabaseConnectionString() As String
             Get
                 Return CType(Me("velbeNoDatabaseConnectionString"),String)

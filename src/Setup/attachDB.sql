@@ -1,6 +1,6 @@
 -- Creates the program's database with its tables and a little starting data. Run again, it adds
 -- no row twice.
--- sqlcmd -S "<computer>\ZEUSPOSDBSERVER" -i attachDB.sql
+-- sqlcmd -S "<computer>\<the instance that dbServerBrowser probes>" -i attachDB.sql
 CREATE DATABASE [POSDATABASE.MDF]
 GO
 USE [POSDATABASE.MDF]

@@ -1,6 +1,7 @@
 Imports POS
 
 Public Class AdapterTests
+    Inherits ProgramTests
     Private Shared ReadOnly unique As New Random()
 
     Private Shared Function UniqueId() As Decimal

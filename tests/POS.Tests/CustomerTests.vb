@@ -35,7 +35,35 @@ Friend Module CustomerSql
     End Function
 End Module
 
+''' <summary>
+''' Tests that reach the database, through the connection the program saves: while no server is
+''' saved, the first run's dialog connects to this computer's instance and saves it.
+''' </summary>
+Public MustInherit Class ProgramTests
+    Public Sub New()
+        If String.IsNullOrEmpty(POS.My.MySettings.Default.DBServer) Then
+            ShowFirstRun(Sub(browser)
+                             browser.btnConnect.PerformClick()
+                             browser.Close()
+                         End Sub)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The startup dialog with no server saved; the steps run once it is up and must close it.
+    ''' Returns the texts of the messages it showed.
+    ''' </summary>
+    Protected Shared Function ShowFirstRun(steps As Action(Of dbServerBrowser)) As List(Of String)
+        POS.My.MySettings.Default.DBServer = ""
+        Using browser As New dbServerBrowser, answers As New Ui(DialogResult.OK, DialogResult.OK)
+            Ui.ShowDialog(browser, Sub() steps(browser))
+            Return answers.Texts
+        End Using
+    End Function
+End Class
+
 Public Class CustomerTests
+    Inherits ProgramTests
     Private Shared Function OpenScreen() As frmCustomers
         With POS.My.MyProject.Forms.frmEmpValidator
             .EmployeeID.Text = "1"

@@ -1,6 +1,7 @@
 Imports POS
 
 Public Class EmployeeAndKeyboardTests
+    Inherits ProgramTests
 
     ''' <summary>Clicks the key named btn + key, as a user taps it.</summary>
     Private Shared Sub Press(keys As Control, key As String)

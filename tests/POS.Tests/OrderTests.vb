@@ -2,6 +2,7 @@ Imports System.Runtime.ExceptionServices
 Imports POS
 
 Public Class OrderTests
+    Inherits ProgramTests
     ' The customer screen's default instance, as the program opens it, with an employee of the
     ' given security level validated and the customer of the phone found.
     Private Shared Function OpenCustomerScreen(phone As String, Optional level As String = "2") As frmCustomers
@@ -42,6 +43,7 @@ Public Class OrderTests
         Touch(menu, items)
         menu.btnSave.PerformClick()
         Ui.Pump()
+        customers.Close()
         Return CDec(Scalar("SELECT MAX(OrderID) FROM tblOrders WHERE CustomerID = @p0", CDec(customers.txtCustID.Text)))
     End Function
 
@@ -70,6 +72,26 @@ Public Class OrderTests
         timer.Dispose()
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
         Assert.True(shown, GetType(T).Name & " was not shown")
+    End Sub
+
+    ' The customer screen as the main window's Customers button opens it: the PIN's employee, the
+    ' screen shown modally and the customer of the phone found; the steps must close the screen.
+    Private Shared Sub FromMainWindow(pin As String, phone As String, steps As Action(Of frmCustomers))
+        Dim main = POS.My.MyProject.Forms.frmMain
+        main.Show()
+        OnDialog(Of frmCustomers)(
+            Sub() OnDialog(Of frmEmpValidator)(AddressOf main.btnCustomers.PerformClick,
+                Sub(validator)
+                    validator.txtPIN.Text = pin
+                    validator.btnOK.PerformClick()
+                End Sub),
+            Sub(customers)
+                customers.txtPhoneNumber.Text = phone
+                customers.btnSearch.PerformClick()
+                Ui.Pump()
+                steps(customers)
+            End Sub)
+        main.Close()
     End Sub
 
     Private Shared Sub ShowTab(customers As frmCustomers, index As Integer)
@@ -123,15 +145,16 @@ Public Class OrderTests
         AddCustomer(phone, "Rita", "Recall")
         Dim burger = AddItem("Burger", 8.5D), fries = AddItem("Fries", 3.25D), soda = AddItem("Soda", 1.75D)
         Dim orderID = PlaceOrder(OpenCustomerScreen(phone), burger, fries)
-        Dim customers = OpenCustomerScreen(phone)
-        ShowTab(customers, 2)
-        OnDialog(Of frmOpenOrders)(AddressOf customers.btnRecall.PerformClick,
-            Sub(list)
-                Assert.Equal("Rita Recall", list.Text)
-                Assert.Equal(1, list.dgvOrders.Rows.Count)
-                list.btnRecall.PerformClick()
+        FromMainWindow("2222", phone,
+            Sub(customers)
+                ShowTab(customers, 2)
+                OnDialog(Of frmOpenOrders)(AddressOf customers.btnRecall.PerformClick,
+                    Sub(list)
+                        Assert.Equal("Rita Recall", list.Text)
+                        Assert.Equal(1, list.dgvOrders.Rows.Count)
+                        list.btnRecall.PerformClick()
+                    End Sub)
             End Sub)
-        Assert.True(customers.IsDisposed)
         Dim menu = POS.My.MyProject.Forms.frmMenu
         Ui.Pump()
         Assert.True(menu.Visible)
@@ -152,27 +175,29 @@ Public Class OrderTests
         AddCustomer(phone, "Sid", "Settle")
         Dim firstID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Fries", 3.25D))
         Dim orderID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Pizza", 12D))
-        Dim customers = OpenCustomerScreen(phone, level:="2")
-        ShowTab(customers, 2)
-        ' The second order's item on the Open Orders tab is clicked, as a user picks it.
-        Dim items = customers.DataRepeaterOrders.Controls.Cast(Of Control).Where(Function(c) c.Controls.ContainsKey("OrderIDLabel1")).ToList()
-        Assert.Equal(2, items.Count)
-        Dim second = items.Single(Function(c) c.Controls("OrderIDLabel1").Text = orderID.ToString())
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(second, {EventArgs.Empty})
-        OnDialog(Of frmSettle)(AddressOf customers.btnSettle.PerformClick,
-            Sub(settle)
-                Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
-                Assert.Contains("12.00", settle.lblAmountDue.Text)
-                settle.txtAmountTendered.Text = "5"
-                settle.btnPay.PerformClick()
-                Assert.Contains("7.00", settle.lblAmountDue.Text)
-                Assert.True(CBool(Scalar("SELECT OrderOpen FROM tblOrders WHERE OrderID = @p0", orderID)))
-                settle.txtAmountTendered.Text = "10"
-                settle.btnPay.PerformClick()
-                Assert.Contains("3.00", settle.lblChange.Text)
-                Assert.Contains("0.00", settle.lblAmountDue.Text)
-                Assert.False(settle.btnPay.Enabled)
-                settle.btnDone.PerformClick()
+        FromMainWindow("2222", phone,
+            Sub(customers)
+                ShowTab(customers, 2)
+                ' The second order's item on the Open Orders tab is clicked, as a user picks it.
+                Dim items = customers.DataRepeaterOrders.Controls.Cast(Of Control).Where(Function(c) c.Controls.ContainsKey("OrderIDLabel1")).ToList()
+                Assert.Equal(2, items.Count)
+                Dim second = items.Single(Function(c) c.Controls("OrderIDLabel1").Text = orderID.ToString())
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(second, {EventArgs.Empty})
+                OnDialog(Of frmSettle)(AddressOf customers.btnSettle.PerformClick,
+                    Sub(settle)
+                        Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
+                        Assert.Contains("12.00", settle.lblAmountDue.Text)
+                        settle.txtAmountTendered.Text = "5"
+                        settle.btnPay.PerformClick()
+                        Assert.Contains("7.00", settle.lblAmountDue.Text)
+                        Assert.True(CBool(Scalar("SELECT OrderOpen FROM tblOrders WHERE OrderID = @p0", orderID)))
+                        settle.txtAmountTendered.Text = "10"
+                        settle.btnPay.PerformClick()
+                        Assert.Contains("3.00", settle.lblChange.Text)
+                        Assert.Contains("0.00", settle.lblAmountDue.Text)
+                        Assert.False(settle.btnPay.Enabled)
+                        settle.btnDone.PerformClick()
+                    End Sub)
             End Sub)
 
         Assert.False(CBool(Scalar("SELECT OrderOpen FROM tblOrders WHERE OrderID = @p0", orderID)))
@@ -180,21 +205,21 @@ Public Class OrderTests
         Assert.Equal(12D, Amount("SELECT SUM(AmountPaid) FROM tblPayments WHERE OrderID = @p0", orderID))
         Assert.Equal(15D, Amount("SELECT SUM(AmountTendered) FROM tblPayments WHERE OrderID = @p0", orderID))
 
-        customers = OpenCustomerScreen(phone)
-        ShowTab(customers, 2)
-        Assert.Equal({firstID}, customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))))
-        ShowTab(customers, 3)
-        Assert.Equal({firstID, orderID}, customers.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))).OrderBy(Function(id) id))
+        Dim history = OpenCustomerScreen(phone)
+        ShowTab(history, 2)
+        Assert.Equal({firstID}, history.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))))
+        ShowTab(history, 3)
+        Assert.Equal({firstID, orderID}, history.OrdersDataSet.tblOpenOrders.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("OrderID"))).OrderBy(Function(id) id))
         ' The history's range: From tomorrow finds none; To today takes today's orders.
-        customers.DateTimePickerFrom.Value = Now.Date.AddDays(1)
-        customers.DateTimePickerTo.Value = Now.Date.AddDays(1)
-        customers.btnRefresh.PerformClick()
-        Assert.Equal(0, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
-        customers.DateTimePickerFrom.Value = Now.Date
-        customers.DateTimePickerTo.Value = Now.Date
-        customers.btnRefresh.PerformClick()
-        Assert.Equal(2, customers.OrdersDataSet.tblOpenOrders.Rows.Count)
-        customers.Close()
+        history.DateTimePickerFrom.Value = Now.Date.AddDays(1)
+        history.DateTimePickerTo.Value = Now.Date.AddDays(1)
+        history.btnRefresh.PerformClick()
+        Assert.Equal(0, history.OrdersDataSet.tblOpenOrders.Rows.Count)
+        history.DateTimePickerFrom.Value = Now.Date
+        history.DateTimePickerTo.Value = Now.Date
+        history.btnRefresh.PerformClick()
+        Assert.Equal(2, history.OrdersDataSet.tblOpenOrders.Rows.Count)
+        history.Close()
     End Sub
 
     <Fact>
@@ -202,11 +227,13 @@ Public Class OrderTests
         Dim phone = UniquePhone()
         AddCustomer(phone, "Abe", "Authorize")
         Dim orderID = PlaceOrder(OpenCustomerScreen(phone, level:="1"), AddItem("Fries", 3.25D))
-        Dim customers = OpenCustomerScreen(phone, level:="1")
-        ShowTab(customers, 2)
-        Assert.True(customers.btnRecall.Visible)
-        Assert.False(customers.btnSettle.Visible)
-        customers.Close()
+        FromMainWindow("1111", phone,
+            Sub(customers)
+                ShowTab(customers, 2)
+                Assert.True(customers.btnRecall.Visible)
+                Assert.False(customers.btnSettle.Visible)
+                customers.btnDone.PerformClick()
+            End Sub)
 
         ' A cashier signed in on a showing menu: the customer screen then has no security level.
         Dim settings = POS.My.MySettings.Default
@@ -215,29 +242,30 @@ Public Class OrderTests
         Dim menu = POS.My.MyProject.Forms.frmMenu
         menu.Show()
         Try
-            customers = OpenCustomerScreen(phone)
-            ShowTab(customers, 2)
-            Using ui As New Ui(DialogResult.OK)
-                OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
-                    Sub(validator)
-                        validator.txtPIN.Text = "1111"
-                        validator.btnOK.PerformClick()
-                    End Sub)
-                Assert.Equal({"You are not authorized to receive payments."}, ui.Texts)
-            End Using
-            OnDialog(Of frmSettle)(
-                Sub() OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
-                    Sub(validator)
-                        validator.txtPIN.Text = "2222"
-                        validator.btnOK.PerformClick()
-                    End Sub),
-                Sub(settle)
-                    Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
-                    Assert.Equal("3", settle.txtEmpID.Text)
-                    Assert.Contains("3.25", settle.lblAmountDue.Text)
-                    settle.btnDone.PerformClick()
+            FromMainWindow("2222", phone,
+                Sub(customers)
+                    ShowTab(customers, 2)
+                    Using ui As New Ui(DialogResult.OK)
+                        OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
+                            Sub(validator)
+                                validator.txtPIN.Text = "1111"
+                                validator.btnOK.PerformClick()
+                            End Sub)
+                        Assert.Equal({"You are not authorized to receive payments."}, ui.Texts)
+                    End Using
+                    OnDialog(Of frmSettle)(
+                        Sub() OnDialog(Of frmEmpValidator)(AddressOf customers.btnSettle.PerformClick,
+                            Sub(validator)
+                                validator.txtPIN.Text = "2222"
+                                validator.btnOK.PerformClick()
+                            End Sub),
+                        Sub(settle)
+                            Assert.Equal(orderID.ToString(), settle.txtSearchOrderID.Text)
+                            Assert.Equal("3", settle.txtEmpID.Text)
+                            Assert.Contains("3.25", settle.lblAmountDue.Text)
+                            settle.btnDone.PerformClick()
+                        End Sub)
                 End Sub)
-            Assert.True(customers.IsDisposed)
         Finally
             settings.AskPasswordForMenuEntry = True
             settings.CurrentCashierID = 0
@@ -250,7 +278,6 @@ Public Class OrderTests
         Dim phone = UniquePhone()
         AddCustomer(phone, "Nora", "Numbers")
         Dim orderID = PlaceOrder(OpenCustomerScreen(phone), AddItem("Soda", 1.75D))
-        POS.My.MyProject.Forms.frmCustomers.Close()
         Dim settle = POS.My.MyProject.Forms.frmSettle
         settle.txtSearchOrderID.Text = orderID.ToString()
         settle.ChkBoxOrder.Checked = True

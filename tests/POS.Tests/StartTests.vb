@@ -2,6 +2,7 @@ Imports System.ServiceModel.Channels
 Imports System.Xml
 
 Public Class StartTests
+    Inherits ProgramTests
 
     Private Shared ReadOnly Property Settings As POS.My.MySettings
         Get
@@ -11,13 +12,12 @@ Public Class StartTests
 
     <Fact>
     Public Sub SavedServerConnectsAtOnceAndTheMainWindowShows()
-        Settings.DBServer = "localhost\ZEUSPOSDBSERVER"
+        Settings.stringConnection = ""
         Dim main = POS.My.MyProject.Forms.frmMain
         main.Show()
         Ui.Pump()
         Assert.True(main.Visible)
-        Assert.Contains("Data Source=localhost\ZEUSPOSDBSERVER;", Settings.stringConnection)
-        Assert.Contains("localhost\ZEUSPOSDBSERVER", Settings.twinPosDatabaseConnectionString)
+        Assert.Contains("Data Source=" & Settings.DBServer & ";", Settings.twinPosDatabaseConnectionString)
         Assert.False(POS.My.MyProject.Forms.dbServerBrowser.Visible)
         main.Close()
     End Sub
@@ -27,19 +27,16 @@ Public Class StartTests
     ''' computer's instance is listed, Connect attaches the database and the mode is chosen.
     ''' </summary>
     Private Shared Sub FirstRun(chooseMode As Func(Of dbServerBrowser, Button))
-        Settings.DBServer = ""
-        Using browser As New dbServerBrowser, answers As New Ui(DialogResult.OK, DialogResult.OK)
-            Ui.ShowDialog(browser,
-                Sub()
-                    Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
-                    browser.btnConnect.PerformClick()
-                    Assert.True(browser.PanelOperationMode.Visible)
-                    chooseMode(browser).PerformClick()
-                End Sub)
-            Assert.StartsWith("Error While Reading Directories", answers.Texts(0))
-            Assert.Equal("Database created successfully.", answers.Texts(1))
-        End Using
-        Assert.Equal(POS.My.MyProject.Computer.Name & "\ZEUSPOSDBSERVER", Settings.DBServer)
+        Dim texts = ShowFirstRun(
+            Sub(browser)
+                Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
+                browser.btnConnect.PerformClick()
+                Assert.True(browser.PanelOperationMode.Visible)
+                chooseMode(browser).PerformClick()
+            End Sub)
+        Assert.StartsWith("Error While Reading Directories", texts(0))
+        Assert.Equal("Database created successfully.", texts(1))
+        Assert.StartsWith(POS.My.MyProject.Computer.Name & "\", Settings.DBServer)
         Assert.Contains("Data Source=" & Settings.DBServer & ";Database=POSDATABASE.MDF;", Settings.twinPosDatabaseConnectionString)
     End Sub
 
@@ -76,7 +73,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub SpanishCaptionsWhenTheCultureIsSpanish()
-        Settings.DBServer = "localhost\ZEUSPOSDBSERVER"
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
         Try

@@ -1,10 +1,12 @@
 Imports POS
 
 Public Class SystemUtilsTests
+    Inherits ProgramTests
 
     <Fact>
     Public Sub OnlyAServerThatAcceptsTheLoginPassesTheTest()
-        Assert.True(systemUtils.testDBServer("localhost\ZEUSPOSDBSERVER"))
-        Assert.False(systemUtils.testDBServer("nosuchhost.invalid\ZEUSPOSDBSERVER"))
+        Dim server = POS.My.MySettings.Default.DBServer
+        Assert.True(systemUtils.testDBServer(server))
+        Assert.False(systemUtils.testDBServer(server.Replace(POS.My.MyProject.Computer.Name, "nosuchhost.invalid")))
     End Sub
 End Class
