@@ -578,11 +578,13 @@ Public Class frmCustomers
     ''' <summary>
     ''' Settle and Recall dispose this screen before they show their dialog. Under Mono, a modal form
     ''' disposed inside its own modal loop posts the quit that ends that loop: the dialog shown next
-    ''' takes it and closes at once, and this loop never ends. While modal, the screen is closed
-    ''' instead; frmMain disposes it once its loop is over.
+    ''' takes it and closes at once, and this loop never ends. While modal, the screen's result is
+    ''' set and it is hidden instead, which ends the loop as Close does but without Close's
+    ''' validation: a customer added here fails it, as the empty order count does not parse.
+    ''' frmMain disposes the screen once its loop is over.
     ''' </summary>
     Private Overloads Sub Dispose()
-        If Modal Then Close() Else MyBase.Dispose()
+        If Modal Then DialogResult = DialogResult.Cancel : Hide() Else MyBase.Dispose()
     End Sub
 
     Private Sub btnRecall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecall.Click

@@ -64,7 +64,8 @@ Public Class OrderTests
                     steps(dialog)
                 Catch ex As Exception
                     failure = ex
-                    dialog.Close()
+                    ' Without Close's validation, which a screen left open may fail.
+                    dialog.DialogResult = DialogResult.Cancel
                 End Try
             End Sub
         timer.Start()
@@ -141,20 +142,31 @@ Public Class OrderTests
 
     <Fact>
     Public Sub RecalledOrderShowsItsLinesAndTakesMore()
-        Dim phone = UniquePhone()
-        AddCustomer(phone, "Rita", "Recall")
         Dim burger = AddItem("Burger", 8.5D), fries = AddItem("Fries", 3.25D), soda = AddItem("Soda", 1.75D)
-        Dim orderID = PlaceOrder(OpenCustomerScreen(phone), burger, fries)
-        FromMainWindow("2222", phone,
-            Sub(customers)
-                ShowTab(customers, 2)
-                OnDialog(Of frmOpenOrders)(AddressOf customers.btnRecall.PerformClick,
-                    Sub(list)
-                        Assert.Equal("Rita Recall", list.Text)
-                        Assert.Equal(1, list.dgvOrders.Rows.Count)
-                        list.btnRecall.PerformClick()
-                    End Sub)
-            End Sub)
+        Dim customerID As Decimal
+        ' The customer is added on the screen and the order taken there, then recalled.
+        Using ui As New Ui(DialogResult.Yes)
+            FromMainWindow("2222", UniquePhone(),
+                Sub(customers)
+                    customers.CustomerNameTextBox.Text = "Rita"
+                    customers.CustomerLastNameTextBox.Text = "Recall"
+                    customers.btnSaveSettings.PerformClick()
+                    customerID = CDec(customers.txtCustID.Text)
+                    customers.btnNewOrder.PerformClick()
+                    Ui.Pump()
+                    Touch(POS.My.MyProject.Forms.frmMenu, burger, fries)
+                    POS.My.MyProject.Forms.frmMenu.btnSave.PerformClick()
+                    ShowTab(customers, 2)
+                    OnDialog(Of frmOpenOrders)(AddressOf customers.btnRecall.PerformClick,
+                        Sub(list)
+                            Assert.Equal("Rita Recall", list.Text)
+                            Assert.Equal(1, list.dgvOrders.Rows.Count)
+                            list.btnRecall.PerformClick()
+                        End Sub)
+                    Assert.False(customers.Visible, "The customer screen is still open.")
+                End Sub)
+        End Using
+        Dim orderID = Amount("SELECT OrderID FROM tblOrders WHERE CustomerID = @p0", customerID)
         Dim menu = POS.My.MyProject.Forms.frmMenu
         Ui.Pump()
         Assert.True(menu.Visible)
