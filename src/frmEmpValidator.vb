@@ -12,6 +12,13 @@ Public Class frmEmpValidator
         Next
     End Sub
 
+    ''' <summary>
+    ''' Each showing starts in the PIN box, as the first does, so digits typed on a keyboard go into it.
+    ''' </summary>
+    Private Sub frmEmpValidator_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+        If Visible Then ActiveControl = txtPIN
+    End Sub
+
     Private Sub digit_Click(ByVal sender As Object, ByVal e As EventArgs)
         txtPIN.AppendText(CType(sender, Button).Text)
     End Sub

@@ -34,11 +34,20 @@ Public Class EmployeeAndKeyboardTests
                     Assert.True(validator.Visible)
                     Assert.Equal("", validator.txtPIN.Text)
                     Tap(validator, "2222")
+                    ' Clicked as a user does, which leaves the focus on OK.
+                    validator.btnOK.Select()
                     validator.btnOK.PerformClick()
                 End Sub)
             Assert.Equal(DialogResult.OK, result)
             Assert.Equal({"3", "Carla", "Cashier", "2", "True"},
                          {validator.EmployeeID.Text, validator.EmpFirstName.Text, validator.EmpLastName.Text, validator.SecurityLevel.Text, validator.IsCashier.Text})
+            ' Shown again, it takes keyboard digits in the PIN box.
+            Dim pinFocused = False
+            Ui.ShowDialog(validator, Sub()
+                                         pinFocused = validator.txtPIN.Focused
+                                         validator.btnCancel.PerformClick()
+                                     End Sub)
+            Assert.True(pinFocused)
         End Using
     End Sub
 
