@@ -36,6 +36,7 @@ Public Class frmEmpValidator
             Else
                 MsgBox("Wrong PIN.", MsgBoxStyle.Exclamation)
             End If
+            ActiveControl = txtPIN
             Return
         End If
         Dim employee As DataRow = employees.Rows(0)

@@ -29,12 +29,15 @@ Public Class EmployeeAndKeyboardTests
             Dim result = Ui.ShowDialog(validator,
                 Sub()
                     Tap(validator, "9999")
+                    ' Clicked as a user does, which leaves the focus on OK.
+                    validator.btnOK.Select()
                     validator.btnOK.PerformClick()
                     Assert.Equal({"Wrong PIN."}, ui.Texts)
                     Assert.True(validator.Visible)
                     Assert.Equal("", validator.txtPIN.Text)
+                    ' The window manager gives the keyboard back to the dialog's active control.
+                    Assert.Same(validator.txtPIN, validator.ActiveControl)
                     Tap(validator, "2222")
-                    ' Clicked as a user does, which leaves the focus on OK.
                     validator.btnOK.Select()
                     validator.btnOK.PerformClick()
                 End Sub)
