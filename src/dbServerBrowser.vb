@@ -59,7 +59,7 @@ Public Class dbServerBrowser
                     dbServerList = FindDBServers(computerList)
 
                     If dbServerList.Count > 0 Then
-
+                        flagServerFound = True
                         cbxServers.Items.Add(My.Computer.Name)
                         cbxServers.SelectedIndex = 0
                     End If
@@ -212,12 +212,16 @@ Public Class dbServerBrowser
                                     'Adds computer name to list
                                     computerList.Add(computerDirectory.Name)
                             End Select
+                            computerDirectory.Dispose()
                         Next
+                        domainComputers.Dispose()
                 End Select
+                domainDirectory.Dispose()
             Next
         Catch ex As Exception
             MsgBox("Error While Reading Directories : " & ex.Message.ToString)
         Finally
+            myDirectory.Dispose()
             myDirectory = Nothing
         End Try
 
@@ -236,8 +240,9 @@ Public Class dbServerBrowser
                 ' If nothing is selected, the & operator treats Nothing as empty, so the value is
                 ' only the instance suffix.
                 selectedValue = cbxServers.SelectedItem & "\ZEUSPOSDBSERVER"
-                ' attachDB ends the application when flagServerFound is False.
-                attachDB()
+                ' attachDB ends the application when flagServerFound is False. Nothing is saved when
+                ' sqlcmd could not attach the database.
+                If Not attachDB() Then Exit Sub
             Else
                 selectedValue = My.Settings.DBServer
             End If
@@ -259,7 +264,7 @@ Public Class dbServerBrowser
             My.Settings.Save()
 
             If Not PanelOperationMode.Visible Then
-                btnConnect.DialogResult = System.Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
             End If
 
@@ -287,8 +292,9 @@ Public Class dbServerBrowser
     End Sub
     ''' <summary>
     ''' Runs attachDB.sql through sqlcmd against the selected computer's ZEUSPOSDBSERVER instance.
+    ''' Returns False when sqlcmd did not start or ended with an error code.
     ''' </summary>
-    Private Sub attachDB()
+    Private Function attachDB() As Boolean
 
         Dim dbMessage As String = "Database created successfully."
         Dim notRegisteredMessage As String = "Database not registered."
@@ -338,13 +344,16 @@ Public Class dbServerBrowser
                     infoPos.Arguments = "-S """ & dbServer.Replace("""", "") & """ -i " & setupDrive & "\attachDB.sql"
                     infoPos.WindowStyle = ProcessWindowStyle.Hidden
                     Try
-                        Process.Start(infoPos)
+                        Dim sqlCmd As Process = Process.Start(infoPos)
+                        ' sqlcmd ends with an error code when it cannot connect or read the script.
+                        sqlCmd.WaitForExit()
+                        If sqlCmd.ExitCode <> 0 Then Throw New Exception(notRegisteredMessage)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Me.Cursor = Cursors.Default 'Show Cursor Default.
+                        Return False
                     End Try
 
-                    ' Process.Start does not wait for sqlcmd to finish, so this message follows
-                    ' the launch, not the script's result.
                     MsgBox(dbMessage)
                     Me.Cursor = Cursors.Default 'Show Cursor Default.
                 End If
@@ -358,9 +367,11 @@ Public Class dbServerBrowser
         Catch ex As Exception
             MsgBox(ex.Message)
             Me.Cursor = Cursors.Default 'Show Cursor Default.
+            Return False
         End Try
+        Return True
 
-    End Sub
+    End Function
     Private Sub removeOtherSQLServer()
 
         ' Runs backwards so that RemoveAt does not shift rows that have not been visited yet.

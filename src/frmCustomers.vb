@@ -232,6 +232,7 @@ Public Class frmCustomers
         End If
         Me.TblCustomersTableAdapter.FillByPhoneNumber(Me.DataSetCustomers.tblCustomers, txtPhoneNumber.Text)
         If TblCustomersBindingSource.Count = 0 Then
+            btnDelete.Enabled = False
 
             If MsgBox(Message, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' Nothing found: this reuses the New Customer handler, which adds an empty row and
@@ -297,6 +298,7 @@ Public Class frmCustomers
                 TblCustomersTableAdapter.SetCustomerInvisible(CustomerIDTextBox.Text)
                 txtPhoneNumber.Text = ""
                 Me.TblCustomersTableAdapter.FillByPhoneNumber(Me.DataSetCustomers.tblCustomers, txtPhoneNumber.Text)
+                btnDelete.Enabled = False
                 TabControlCustomers.SelectTab("TabPageSearchCustomer")
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -516,7 +518,7 @@ Public Class frmCustomers
             btnNewCustomer.Visible = True
             btnDelete.Visible = True
             btnEdit.Visible = True
-            btnNewOrder.Visible = True
+            btnNewOrder.Visible = Not flagHideNewOrderButton
             btnSettle.Visible = False
             btnRecall.Visible = False
         End If

@@ -112,6 +112,14 @@ Public Class CustomerTests
             Assert.True(form.btnDelete.Enabled)
             Assert.True(form.btnNewOrder.Visible)
         End Using
+        ' A caller that forbids new orders here: no tab brings New Order back.
+        Using form As New frmCustomers With {.flagHideNewOrderButton = True}
+            form.Show()
+            Search(form, phone)
+            form.TabControlCustomers.SelectedTab = form.TabPageCustomerInfo
+            Ui.Pump()
+            Assert.False(form.btnNewOrder.Visible)
+        End Using
     End Sub
 
     <Fact>
@@ -127,10 +135,15 @@ Public Class CustomerTests
             Search(form, "555123")
             Assert.Equal("", form.CustomerPhoneTextBox.Text)
         End Using
+        Dim foundPhone = UniquePhone()
+        AddCustomer(foundPhone, "Fay", "Found")
         Using form = OpenScreen(), ui As New Ui(DialogResult.No)
+            Search(form, foundPhone)
             Search(form, phone)
             Assert.Equal("", form.txtPhoneNumber.Text)
             Assert.False(form.btnSaveSettings.Visible)
+            ' The found customer is gone from the grid, so there is none to delete.
+            Assert.False(form.btnDelete.Enabled)
         End Using
     End Sub
 
@@ -191,6 +204,7 @@ Public Class CustomerTests
                 Assert.Equal({"Do you want to delete customer: Dora Deleted"}, ui.Texts)
             End Using
             Assert.Equal(0, form.TblCustomersBindingSource.Count)
+            Assert.False(form.btnDelete.Enabled)
             Using ui As New Ui(DialogResult.No)
                 Search(form, phone)
                 Assert.Single(ui.Texts)

@@ -19,6 +19,7 @@ Public Class StartTests
         Assert.True(main.Visible)
         Assert.Contains("Data Source=" & Settings.DBServer & ";", Settings.twinPosDatabaseConnectionString)
         Assert.False(POS.My.MyProject.Forms.dbServerBrowser.Visible)
+        Assert.Equal(DialogResult.OK, POS.My.MyProject.Forms.dbServerBrowser.DialogResult)
         main.Close()
     End Sub
 
@@ -69,6 +70,39 @@ Public Class StartTests
                 Next
             Next
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the first run with a file that start-db.sh lays out in the program's folder moved away.
+    ''' </summary>
+    Private Shared Function FirstRunWithout(file As String, steps As Action(Of dbServerBrowser)) As List(Of String)
+        IO.File.Move(file, file & ".away")
+        Try
+            Return ShowFirstRun(steps)
+        Finally
+            IO.File.Move(file & ".away", file)
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub FirstRunSavesTheServerOnlyWhenSqlcmdAttachedTheDatabase()
+        ' The script sqlcmd is given cannot be read: nothing is saved and the dialog stays.
+        Dim texts = FirstRunWithout("C:ZenrilinPOSSetupattachDB.sql",
+            Sub(browser)
+                browser.btnConnect.PerformClick()
+                Assert.False(browser.PanelOperationMode.Visible)
+                browser.Close()
+            End Sub)
+        Assert.Equal("Database not registered.", texts(1))
+        Assert.Equal("", Settings.DBServer)
+        ' No sqlcmd where it is looked for: this computer's server is still offered.
+        texts = FirstRunWithout("C:\Program Files\Microsoft SQL Server\90\Tools\Binn\sqlcmd.exe",
+            Sub(browser)
+                Assert.True(browser.btnConnect.Enabled)
+                Assert.Equal(POS.My.MyProject.Computer.Name, browser.cbxServers.Text)
+                browser.Close()
+            End Sub)
+        Assert.Single(texts)
     End Sub
 
     <Fact>
