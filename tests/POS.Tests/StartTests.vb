@@ -87,7 +87,7 @@ Public Class StartTests
     <Fact>
     Public Sub FirstRunSavesTheServerOnlyWhenSqlcmdAttachedTheDatabase()
         ' The script sqlcmd is given cannot be read: nothing is saved and the dialog stays.
-        Dim texts = FirstRunWithout("C:ZenrilinPOSSetupattachDB.sql",
+        Dim texts = FirstRunWithout(IO.Directory.GetFiles(".", "*attachDB.sql").Single(),
             Sub(browser)
                 browser.btnConnect.PerformClick()
                 Assert.False(browser.PanelOperationMode.Visible)
