@@ -219,7 +219,7 @@ Public Class dbServerBrowser
                 domainDirectory.Dispose()
             Next
         Catch ex As Exception
-            MsgBox("Error While Reading Directories : " & ex.Message.ToString)
+            MsgBox("Error While Reading Directories : " & ex.Message)
         Finally
             myDirectory.Dispose()
             myDirectory = Nothing
@@ -412,12 +412,7 @@ Public Class dbServerBrowser
 
         Dim listResult As New List(Of String)
 
-        Dim dbswitch As Boolean
-        Dim dbName As String
-
         For Each item In serverList
-
-            dbName = item
 
             Dim conString As String = "Data Source=" & item & "\ZEUSPOSDBSERVER;" &
                                              "User ID=sa;" &
@@ -431,13 +426,9 @@ Public Class dbServerBrowser
                 newSqlCon.Open()
                 If newSqlCon.State = ConnectionState.Open Then
                     newSqlCon.Close()
-                    dbswitch = True
                     listResult.Add(item)
-                Else
-                    dbswitch = False
                 End If
             Catch ex As Exception
-                dbswitch = False
             End Try
 
         Next
