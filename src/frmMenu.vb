@@ -1,7 +1,7 @@
 Public Class frmMenu
     Public flagDeliveryOrderFromCustomerScreen As Boolean
     ''' <summary>
-    ''' Recall waits while this is set; nothing sets it in the customer screen's jobs.
+    ''' Recall waits while this is set; no form of this program sets it.
     ''' </summary>
     Public setTableFromEntree As Boolean
     ''' <summary>
